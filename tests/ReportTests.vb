@@ -15,7 +15,7 @@ Public Class ReportTests
             "<tr class=""alt""><td>a2</td>.*<tr><td>a3</td>.*<td>Total</td><td>7</td>.*</table>.*<b> Group  B</b>.*" &
             "<table>.*<tr><td>b1</td>.*<td>Total</td><td>5</td>.*</table>.*End of report", html)
         Assert.Equal(3, html.Split("<table>").Length)
-        Assert.Equal(html.IndexOf("alt"), html.LastIndexOf("alt"))
+        Assert.Equal(html.IndexOf("""alt"""), html.LastIndexOf("""alt"""))
     End Sub
 
     <Fact>
